@@ -381,6 +381,8 @@ Partial Public Class mFrmBUMON_OUT
         Dim Index As Integer
 
         CntFP.mcntFP_Init()
+        ' subProc_Cancel reads the panel through gcntFP, also when the first listing is declined.
+        gcntFP = CntFP
         'ファンクションキーのコントロール
         'ファンクションキーの使用をセット（個別）
         CntFP.mcntFPintF_FUNC(0) = True
