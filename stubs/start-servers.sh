@@ -34,7 +34,8 @@ if [ "$(psql -h 127.0.0.1 -p "$port" -U bumon -d bumon -qtAc "SELECT to_regclass
 fi
 
 if [ "$(id -u)" = 0 ]; then
-  lpstat -r >/dev/null 2>&1 || /etc/init.d/cups start >/dev/null
+  lpstat -r 2>/dev/null | grep -q 'is running' || /etc/init.d/cups start >/dev/null
+  for _ in $(seq 50); do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 0.2; done
   lpstat -p PDF >/dev/null 2>&1 ||
     lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 fi
