@@ -87,6 +87,7 @@ Public Class clsCommDB
             Using dlg As New SaveFileDialog
                 dlg.Title = mstrCSV_Write_Title
                 dlg.InitialDirectory = IO.Path.Combine(mstrPATH, mstrCSV_Write_Path)
+                IO.Directory.CreateDirectory(dlg.InitialDirectory)          '設定のフォルダがまだ無いとき
                 dlg.FileName = mstrCSV_Write_Name
                 dlg.Filter = mstrCSV_Write_Filter
                 dlg.AddExtension = False

@@ -117,6 +117,23 @@ Public Class ListTests
     End Sub
 
     <Fact>
+    Public Sub Select_ADisabledKeyDoesNothing()
+        Reset()
+        Dim frm As New mFrmBUMON_OUT With {.mintInMode = 0, .mintInMaster = conBumon, .mintInKaisya = Kaisya,
+                                           .mblnInCond1_Flag = True, .mlngInCond1_To = 9999}
+        frm.mblnIn有効(conBumon_Cd) = True
+        frm.mblnIn有効(conBumon_NM) = True
+        Run(frm,
+            Sub(f)
+                Press(f, Keys.F3)
+                Assert.False(FkeyOn(f, conFkey_F12))
+                Press(f, Keys.F12)
+                Assert.True(f.Visible)
+            End Sub)
+        Assert.False(frm.mblnOutFlag)
+    End Sub
+
+    <Fact>
     Public Sub Exit_SavesStaffAndCsvFolderAndClosesItsConnection()
         Reset()
         Dim frm As New mFrmBUMON_OUT
