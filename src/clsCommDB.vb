@@ -24,7 +24,7 @@ Public Class clsCommDB
     Public mstrCSV_Write_File_Name As String
     Public mintCSV_Write_Status As Integer
 
-    Private ReadOnly mSerializer As New XmlSerializer(GetType(clsXml初期設定))
+    Private Shared ReadOnly mSerializer As New XmlSerializer(GetType(clsXml初期設定))   '全インスタンス共通
 
     ''' <summary>初期設定を読み込む。ファイルがない・読めないときは False。</summary>
     Public Function pfc共通開始(ByVal frm As Form) As Boolean
