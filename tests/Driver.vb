@@ -77,9 +77,18 @@ Friend Module Driver
                End Sub
     End Function
 
-    ''' <summary>A key pressed on the form (KeyPreview is on, so the form sees it first).</summary>
-    Friend Sub Press(frm As Form, key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(frm, {New KeyEventArgs(key)})
+    ''' <summary>A key pressed on a control (on the form, KeyPreview lets it see the key first).</summary>
+    Friend Sub Press(ctl As Control, key As Keys)
+        Raise(ctl, "OnKeyDown", New KeyEventArgs(key))
+    End Sub
+
+    ''' <summary>Raises a control's event through its On… method, as a user's action does.</summary>
+    Friend Sub Raise(ctl As Control, onEvent As String, e As EventArgs)
+        Dim ty = ctl.GetType()
+        Do While ty.GetMethod(onEvent, Flags, Nothing, {e.GetType()}, Nothing) Is Nothing
+            ty = ty.BaseType
+        Loop
+        ty.GetMethod(onEvent, Flags, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
     End Sub
 
     Friend Function Ctl(Of T As Control)(frm As Form, name As String) As T

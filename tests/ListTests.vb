@@ -176,9 +176,9 @@ Public Class ListTests
                 dgv.CurrentCell = dgv.Rows(2).Cells(0)
                 Select Case how
                     Case "F12" : Press(f, Keys.F12)
-                    Case "double click" : GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(0, 2)})
-                    Case "Enter" : GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {New KeyEventArgs(Keys.Enter)})
-                    Case Else : GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(0, 2)})
+                    Case "double click" : Raise(dgv, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 2))
+                    Case "Enter" : Press(dgv, Keys.Enter)
+                    Case Else : Raise(dgv, "OnCellContentClick", New DataGridViewCellEventArgs(0, 2))
                 End Select
                 Assert.False(f.Visible)
             End Sub)
