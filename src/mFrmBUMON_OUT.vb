@@ -1648,16 +1648,19 @@ Partial Public Class mFrmBUMON_OUT
     Private Function fncCSV_Write_Title() As Boolean
 
         Dim Title As String
-        ' Each CSV row holds every table column in SELECT order, so this header must list the same
-        ' names in the same order as subNewSQL_Set. GrupName stands for 分類名称, which comes right
-        ' after GRUP. MENKUBN is added only under the same gintTaxFree test as the SELECT.
-        Title = " CD,NM,KANA,GRUP,GrupName,BKUBN1,BKUBN2,ZKUBN,MKUBN,GENKARITU,IKUBN,SYOKA,ISIIRE,KRRKI,KYKF,PBAISU,URITAX,SIRTAX,TAXNO,TAXNO2,TAXNO_D,NBRITU,NBSDATE,NBEDATE,NKUBN1,NKUBN2,ZONE,SIZEKUBN,HINKUBN"
-        ' 2011.02.07
-        If gintTaxFree = 1 Then
-            Title = Title & ",MENKUBN"
-        End If
-        Title = Title & ",BUDUMI_P,BUDUMI_KIN, POSBUMON"
-        ' 2011.02.07
+        Dim intWork_Index As Integer
+        ' Each CSV row holds every table column in SELECT order, so this header must list the names
+        ' of the enabled columns (mbln有効) in the same order as subNewSQL_Set. GrupName stands for
+        ' 分類名称, which comes right after GRUP, and TAXNO brings TAXNO2 and TAXNO_D. MENKUBN is added
+        ' only under the same gintTaxFree test as the SELECT.
+        Dim strTitle() As String = {"", " CD", ",NM", ",KANA", ",GRUP,GrupName", ",BKUBN1", ",BKUBN2", ",ZKUBN", ",MKUBN", ",GENKARITU", ",IKUBN", ",SYOKA", ",ISIIRE", ",KRRKI", ",KYKF", ",PBAISU", ",URITAX", ",SIRTAX", ",TAXNO,TAXNO2,TAXNO_D", ",NBRITU", ",NBSDATE", ",NBEDATE", ",NKUBN1", ",NKUBN2", ",ZONE", ",SIZEKUBN", ",HINKUBN", ",MENKUBN", ",BUDUMI_P", ",BUDUMI_KIN", ", POSBUMON"}
+        Title = ""
+        For intWork_Index = conBumon_Cd To conBumon_POSBUMON
+            ' 2011.02.07
+            If mbln有効(intWork_Index) = True And (intWork_Index <> conBumon_MenKubn Or gintTaxFree = 1) Then
+                Title = Title & strTitle(intWork_Index)
+            End If
+        Next
 
         If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, Title) = True Then
             fncCSV_Write_Title = True

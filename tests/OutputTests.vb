@@ -68,11 +68,20 @@ Public Class OutputTests
     <Theory>
     <InlineData(1)>
     <InlineData(0)>
-    Public Sub Csv_WritesTitleHeaderAndOneLinePerDepartment(taxFree As Integer)
+    <InlineData(1, True)>
+    Public Sub Csv_WritesTitleHeaderAndOneLinePerDepartment(taxFree As Integer, Optional callerColumns As Boolean = False)
         Reset(taxFree)
         Dim path = TempFile(".csv")
         Answer(SaveAs(path))
-        Run(New mFrmBUMON_OUT,
+        Dim frm As New mFrmBUMON_OUT
+        If callerColumns Then       'a calling screen that lists some columns only, F5–F8 on
+            frm = New mFrmBUMON_OUT With {.mintInMode = 0, .mintInMaster = conBumon, .mintInKaisya = Kaisya,
+                                          .mblnInCond1_Flag = True, .mlngInCond1_To = conGroupMax}
+            For Each i In {conBumon_Cd, conBumon_NM, conBumon_GRUP, conBumon_TAXNO, conBumon_MenKubn, conBumon_POSBUMON}
+                frm.mblnIn有効(i) = True
+            Next
+        End If
+        Run(frm,
             Sub(f)
                 Press(f, Keys.F8)
                 Dim panel = Ctl(Of cntFkeyPanel86.cntFkeyPanel86)(f, "CntFP")
@@ -83,8 +92,13 @@ Public Class OutputTests
         Assert.Equal("部門マスター(BUMON)", lines(0))
         Assert.Equal(taxFree = 1, lines(2).Contains(",MENKUBN,"))
         Assert.Equal(4, lines.Length - 3)
-        Assert.StartsWith("12,青果,ｾｲｶ,1,食品,", lines(3))
-        Assert.StartsWith("21,日用品,ﾆﾁﾖｳﾋﾝ,5, ,", lines(4))
+        If callerColumns Then
+            Assert.Equal(" CD,NM,GRUP,GrupName,TAXNO,TAXNO2,TAXNO_D,MENKUBN, POSBUMON", lines(2))
+            Assert.StartsWith("12,青果,1,食品,", lines(3))
+        Else
+            Assert.StartsWith("12,青果,ｾｲｶ,1,食品,", lines(3))
+            Assert.StartsWith("21,日用品,ﾆﾁﾖｳﾋﾝ,5, ,", lines(4))
+        End If
         Assert.Equal(lines(2).Split(","c).Length + 1, lines(3).Split(","c).Length)
         Assert.Equal(IO.Path.GetDirectoryName(path), gstrIniCSV_WRITE_PATHLast)
         Dim log = IO.File.ReadAllText(IO.Path.Combine(gobjCommDB.mstrLOG_Path, gobjCommDB.mstrMs_Log), Text.Encoding.GetEncoding("shift_jis"))
