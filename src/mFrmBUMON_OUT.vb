@@ -1547,7 +1547,7 @@ Partial Public Class mFrmBUMON_OUT
         Call subOutData_Set()
     End Sub
 
-    Private Sub dgvSIRKRT_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
+    Private Sub dgvbody_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
         ' Only a click on the first column selects the row.
         If e.ColumnIndex = 0 Then
             Call subOutData_Set()
