@@ -2,7 +2,7 @@ Imports frmBUMON_Out
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>Start, search, cancel, exit and select (jobs J1 to J4 and J9).</summary>
+''' <summary>Start, search, cancel, exit and select.</summary>
 Public Class ListTests
 
     Private Shared Function Codes(frm As Form) As Integer()
@@ -120,7 +120,7 @@ Public Class ListTests
     Public Sub Select_ADisabledKeyDoesNothing()
         Reset()
         Dim frm As New mFrmBUMON_OUT With {.mintInMode = 0, .mintInMaster = conBumon, .mintInKaisya = Kaisya,
-                                           .mblnInCond1_Flag = True, .mlngInCond1_To = 9999}
+                                           .mblnInCond1_Flag = True, .mlngInCond1_To = conGroupMax}
         frm.mblnIn有効(conBumon_Cd) = True
         frm.mblnIn有効(conBumon_NM) = True
         Run(frm,
@@ -162,7 +162,7 @@ Public Class ListTests
         Dim cnn As New Oracle.DataAccess.Client.OracleConnection With {.ConnectionString = Reset()}
         cnn.Open()
         Dim frm As New mFrmBUMON_OUT With {.mcnnMate = cnn, .mintInMode = 0, .mintInMaster = conBumon, .mintInKaisya = Kaisya,
-                                           .mblnInCond1_Flag = True, .mstrInCond1_Name = "分類:", .mlngInCond1_To = 9999}
+                                           .mblnInCond1_Flag = True, .mstrInCond1_Name = "分類:", .mlngInCond1_To = conGroupMax}
         frm.mblnIn有効(0) = True
         For i = conBumon_Cd To conBumon_POSBUMON
             frm.mblnIn有効(i) = True

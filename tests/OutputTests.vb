@@ -1,6 +1,6 @@
 Imports frmBUMON_Out
 
-''' <summary>Preview, print, PDF and CSV of the listing (jobs J5 to J8).</summary>
+''' <summary>Preview, print, PDF and CSV of the listing.</summary>
 Public Class OutputTests
 
     Private Shared Function TempFile(ext As String) As String
